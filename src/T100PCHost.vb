@@ -1034,9 +1034,9 @@ Partial Public Class T100PCHost
         Dim Rangeval As Integer = CLng(stopval - startVal) \ CLng(StepUnit)
         Dim StopReach As Boolean = False
         Dim i As Integer
-        ' Narrow ranges use one StepUnit per point, up to the point limit. Example: 145000 to
-        ' 145500 gives 21 points.
-        If Rangeval <= Number_of_Data_Points Then
+        ' Narrow ranges use one StepUnit per point while Rangeval + 1 points fit in the limit.
+        ' Example: 145000 to 145500 gives 21 points.
+        If Rangeval < Number_of_Data_Points Then
             StepVal = 1
         Else
             ' Rounded up so that StepVal × (points − 1) ≥ Rangeval, which means stop is always
