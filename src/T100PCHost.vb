@@ -679,7 +679,7 @@ Partial Public Class T100PCHost
 #End Region
 
 #Region "Point List"
-    Private Sub dudPointList_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dudPointList.KeyUp
+    Private Sub dudPointList_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dudPointList.KeyUp, dudPointList.KeyDown
 
         If e.KeyCode = Keys.Enter Or e.KeyCode = Keys.Down Or e.KeyCode = Keys.Up Then
 
