@@ -9,8 +9,9 @@
 '   "n"                the next point f = start + k * step (the last clamped to stop), as the
 '                      line "magnitude,phase" of the reflection coefficient in degrees.
 ' The points come from a modelled antenna, a series RLC: Z = 40 + j400(f/f0 - f0/f) ohm with
-' f0 = 145 MHz below 300 MHz and 435 MHz above. It runs until its standard input ends (as on
-' unplugging), then removes its registry entry.
+' f0 = 145 MHz below 300 MHz and 435 MHz above. Each "D" and each sweep's settings are logged
+' on standard error. It runs until its standard input ends (as on unplugging), then removes its
+' registry entry.
 Imports System.Globalization
 Imports System.Numerics
 Imports System.Runtime.InteropServices
@@ -19,66 +20,36 @@ Imports Microsoft.Win32
 
 Module Analyser
     Private Const SerialCommKey As String = "HARDWARE\DEVICEMAP\SERIALCOMM"
-    Private Const O_RDWR As Integer = 2
-    Private Const O_NOCTTY As Integer = &H100
-
-    <DllImport("libc", SetLastError:=True)>
-    Private Function posix_openpt(flags As Integer) As Integer
-    End Function
-    <DllImport("libc", SetLastError:=True)>
-    Private Function grantpt(fd As Integer) As Integer
-    End Function
-    <DllImport("libc", SetLastError:=True)>
-    Private Function unlockpt(fd As Integer) As Integer
-    End Function
-    <DllImport("libc", SetLastError:=True)>
-    Private Function ptsname(fd As Integer) As IntPtr
-    End Function
-    <DllImport("libc", SetLastError:=True)>
-    Private Function open(path As String, flags As Integer) As Integer
-    End Function
-    <DllImport("libc", SetLastError:=True)>
-    Private Function read(fd As Integer, buffer As Byte(), count As IntPtr) As IntPtr
-    End Function
-    <DllImport("libc", SetLastError:=True)>
-    Private Function write(fd As Integer, buffer As Byte(), count As IntPtr) As IntPtr
-    End Function
 
     Sub Main()
-        Dim master = posix_openpt(O_RDWR Or O_NOCTTY)
-        If master < 0 OrElse grantpt(master) <> 0 OrElse unlockpt(master) <> 0 Then
-            Throw New IO.IOException("No pseudo-terminal: error " & Marshal.GetLastWin32Error())
-        End If
-        Dim port = Marshal.PtrToStringAnsi(ptsname(master))
-        Dim slave = open(port, O_RDWR Or O_NOCTTY)
+        Dim pty As New PseudoTerminal()
         Using key = Registry.LocalMachine.CreateSubKey(SerialCommKey)
-            key.SetValue("\Device\Silabser0", port)
+            key.SetValue("\Device\Silabser0", pty.Port)
         End Using
-        Console.WriteLine(port)
-        Dim device As New Threading.Thread(Sub() Serve(master)) With {.IsBackground = True}
+        Console.WriteLine(pty.Port)
+        Dim device As New Threading.Thread(Sub() Serve(pty)) With {.IsBackground = True}
         device.Start()
         Console.In.ReadToEnd()
         Registry.LocalMachine.DeleteSubKeyTree(SerialCommKey, False)
     End Sub
 
-    Private Sub Serve(master As Integer)
+    Private Sub Serve(pty As PseudoTerminal)
         Dim start, [stop], [step], k As Integer
         Dim field As Integer ' the six-digit number being read: 1 start, 2 stop, 3 step, 0 none
         Dim sweeping As Boolean
         Dim digits = ""
-        Dim b(0) As Byte
-        While read(master, b, New IntPtr(1)).ToInt32() = 1
-            Dim c = ChrW(b(0))
-            If c = "D"c Then
+        Dim c As Integer = pty.ReadChar()
+        While c >= 0
+            If c = AscW("D"c) Then
                 Console.Error.WriteLine("D")
                 field = 0
                 sweeping = False
-            ElseIf c = "m"c Then
+            ElseIf c = AscW("m"c) Then
                 field = 1
                 digits = ""
                 sweeping = False
-            ElseIf field <> 0 AndAlso Char.IsDigit(c) Then
-                digits &= c
+            ElseIf field <> 0 AndAlso Char.IsDigit(ChrW(c)) Then
+                digits &= ChrW(c)
                 If digits.Length = 6 Then
                     Dim value = Integer.Parse(digits, CultureInfo.InvariantCulture)
                     Select Case field
@@ -86,17 +57,18 @@ Module Analyser
                         Case 2 : [stop] = value
                         Case 3 : [step] = value
                     End Select
-                    Reply(master, value.ToString(CultureInfo.InvariantCulture))
+                    pty.WriteLine(value.ToString(CultureInfo.InvariantCulture))
                     digits = ""
                     field = (field + 1) Mod 4
                     k = 0
                     sweeping = field = 0
                     If sweeping Then Console.Error.WriteLine("sweep {0} to {1} step {2}", start, [stop], [step])
                 End If
-            ElseIf c = "n"c AndAlso sweeping Then
-                Reply(master, Reflection(Math.Min(start + k * [step], [stop])))
+            ElseIf c = AscW("n"c) AndAlso sweeping Then
+                pty.WriteLine(Reflection(Math.Min(start + k * [step], [stop])))
                 k += 1
             End If
+            c = pty.ReadChar()
         End While
     End Sub
 
@@ -108,9 +80,57 @@ Module Analyser
         Return gamma.Magnitude.ToString("0.000000", CultureInfo.InvariantCulture) & "," &
             (gamma.Phase * 180 / Math.PI).ToString("0.000", CultureInfo.InvariantCulture)
     End Function
-
-    Private Sub Reply(master As Integer, line As String)
-        Dim bytes = Encoding.ASCII.GetBytes(line & vbCrLf)
-        write(master, bytes, New IntPtr(bytes.Length))
-    End Sub
 End Module
+
+''' <summary>
+''' A pseudo-terminal whose slave end stands for the bridge's serial port. The slave is kept open
+''' here, so that the master never hangs up when the program closes the port.
+''' </summary>
+Public Class PseudoTerminal
+    Private Const O_RDWR As Integer = 2
+    Private Const O_NOCTTY As Integer = &H100
+    Private ReadOnly Master As Integer
+    Public ReadOnly Port As String
+
+    <DllImport("libc", SetLastError:=True)>
+    Private Shared Function posix_openpt(flags As Integer) As Integer
+    End Function
+    <DllImport("libc", SetLastError:=True)>
+    Private Shared Function grantpt(fd As Integer) As Integer
+    End Function
+    <DllImport("libc", SetLastError:=True)>
+    Private Shared Function unlockpt(fd As Integer) As Integer
+    End Function
+    <DllImport("libc", SetLastError:=True)>
+    Private Shared Function ptsname(fd As Integer) As IntPtr
+    End Function
+    <DllImport("libc", SetLastError:=True)>
+    Private Shared Function open(path As String, flags As Integer) As Integer
+    End Function
+    <DllImport("libc", SetLastError:=True)>
+    Private Shared Function read(fd As Integer, buffer As Byte(), count As IntPtr) As IntPtr
+    End Function
+    <DllImport("libc", SetLastError:=True)>
+    Private Shared Function write(fd As Integer, buffer As Byte(), count As IntPtr) As IntPtr
+    End Function
+
+    Public Sub New()
+        Master = posix_openpt(O_RDWR Or O_NOCTTY)
+        If Master < 0 OrElse grantpt(Master) <> 0 OrElse unlockpt(Master) <> 0 Then
+            Throw New IO.IOException("No pseudo-terminal: error " & Marshal.GetLastWin32Error())
+        End If
+        Port = Marshal.PtrToStringAnsi(ptsname(Master))
+        open(Port, O_RDWR Or O_NOCTTY)
+    End Sub
+
+    ''' <summary>The next byte the program wrote to the port, or -1 when none can be read.</summary>
+    Public Function ReadChar() As Integer
+        Dim b(0) As Byte
+        Return If(read(Master, b, New IntPtr(1)).ToInt32() = 1, b(0), -1)
+    End Function
+
+    Public Sub WriteLine(line As String)
+        Dim bytes = Encoding.ASCII.GetBytes(line & vbCrLf)
+        write(Master, bytes, New IntPtr(bytes.Length))
+    End Sub
+End Class
