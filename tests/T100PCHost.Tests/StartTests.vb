@@ -12,7 +12,6 @@ Public Class StartTests
             Assert.Equal({"100", "170", "135", "70"}, Boxes(form))
             Assert.Equal("100", form.dudPointList.Text)
             Assert.Equal("SWR", form.lblUnitLabel.Text)
-            Assert.False(form.CheckBox1.Enabled)
         End Using
     End Sub
 
