@@ -1,6 +1,7 @@
 ' Stand-in for the chart control's chart area, axes and cursors (System.Windows.Forms.DataVisualization).
 ' An axis spans Minimum..Maximum where set, else its data, on a linear or log10 scale, and maps
-' values to pixels of the plot rectangle and back.
+' values to pixels of the plot rectangle and back. A linear vertical axis without a Minimum whose
+' values are all positive starts at zero.
 
 Public Enum DateTimeIntervalType
     Number
@@ -92,7 +93,8 @@ Public Class Axis
         Return If(value > 0, Math.Log10(value), Double.NaN)
     End Function
 
-    ''' <summary>The span drawn, in scale units: Minimum..Maximum where set, else the data's.</summary>
+    ''' <summary>The span drawn, in scale units: Minimum..Maximum where set, else the data's, from zero
+    ''' on a linear vertical axis whose values are all positive.</summary>
     Private Function Range() As (Min As Double, Max As Double)
         Dim lo = Double.PositiveInfinity, hi = Double.NegativeInfinity
         For Each s In Area.SeriesShown()
@@ -104,6 +106,7 @@ Public Class Axis
                 hi = Math.Max(hi, v)
             Next
         Next
+        If IsVertical AndAlso Not IsLogarithmic AndAlso lo > 0 AndAlso lo <= hi Then lo = 0
         If Not Double.IsNaN(Minimum) Then lo = Scale(Minimum)
         If Not Double.IsNaN(Maximum) Then hi = Scale(Maximum)
         If Not lo <= hi Then Return (0, 1)
