@@ -990,13 +990,13 @@ Partial Public Class T100PCHost
                 TextBox9.Text = Band(b_index).Frequency_SPAN / 1000
 
             Case Hz_rdBtn.Checked
-                TextBox5.Text = Band(b_index).Frequency_START / 1000000
+                TextBox5.Text = Band(b_index).Frequency_START * 1000
 
-                TextBox6.Text = Band(b_index).Frequency_STOP / 1000000
+                TextBox6.Text = Band(b_index).Frequency_STOP * 1000
 
-                TextBox8.Text = Band(b_index).Frequency_CENTER / 1000000
+                TextBox8.Text = Band(b_index).Frequency_CENTER * 1000
 
-                TextBox9.Text = Band(b_index).Frequency_SPAN / 1000000
+                TextBox9.Text = Band(b_index).Frequency_SPAN * 1000
 
         End Select
     End Sub
@@ -1244,7 +1244,7 @@ Partial Public Class T100PCHost
                 Case KHz_rdBtn.Checked
                     Label10.Text = "Freq:  " & curFreq.ToString & "KHz"
                 Case Hz_rdBtn.Checked
-                    curFreq /= 1000000
+                    curFreq *= 1000
                     Label10.Text = "Freq:  " & curFreq.ToString & "Hz"
             End Select
 
@@ -1675,6 +1675,7 @@ Partial Public Class T100PCHost
                     Next
 
             End Select
+            TextBoxFont.Dispose()
 
 
             ' The trace is drawn only once the series holds a full table. After the table grows,
@@ -1730,7 +1731,7 @@ Partial Public Class T100PCHost
                     Case KHz_rdBtn.Checked
                         Label12.Text = "Freq:  " & CurFreq.ToString & "KHz"
                     Case Hz_rdBtn.Checked
-                        CurFreq /= 1000000
+                        CurFreq *= 1000
                         Label12.Text = "Freq:  " & CurFreq.ToString & "Hz"
                 End Select
 
@@ -1801,6 +1802,7 @@ Partial Public Class T100PCHost
 
         TextBoxFont = New System.Drawing.Font("Arial", 10, FontStyle.Bold)
         e.Graphics.DrawString(TextVal, TextBoxFont, Brushes.Black, CSng(CentX), CSng(CentY - Circle_R))
+        TextBoxFont.Dispose()
     End Sub
 
     Private Sub DrawCircleText(ByRef e As System.Windows.Forms.PaintEventArgs, Ang As Integer, CentX As Integer, CentY As Integer, Circle_R As Integer, TextVal As String)
@@ -1816,6 +1818,7 @@ Partial Public Class T100PCHost
 
         TextBoxFont = New System.Drawing.Font("Arial", 10, FontStyle.Bold)
         e.Graphics.DrawString(TextVal, TextBoxFont, Brushes.Black, CSng(TextX), CSng(TextY))
+        TextBoxFont.Dispose()
     End Sub
 
     ''' <summary>
@@ -1882,6 +1885,7 @@ Partial Public Class T100PCHost
             e.Graphics.DrawLine(pen, TX + 10, TY + 0, TX + 0, TY + 10)
             e.Graphics.DrawLine(pen, TX + 0, TY + 10, TX + 10, TY + 10)
         End If
+        pen.Dispose()
 
     End Sub
 

@@ -90,6 +90,9 @@ Public Class FrequencyTests
             Assert.Equal(145000, Table(form).First())
             form.MHz_rdBtn.Checked = True
             Assert.Equal({"145", "146", "145.5", "1"}, Boxes(form))
+            form.Hz_rdBtn.Checked = True
+            form.RadioButton4.Checked = True
+            Assert.Equal({"400000000", "470000000", "435000000", "70000000"}, Boxes(form))
         End Using
     End Sub
 End Class
