@@ -202,8 +202,8 @@ Partial Public Class T100PCHost
     Private CheckBox1Enabled As Boolean = False
     Private CheckBox1Checked As Boolean = False
     Public Band(System.Enum.GetNames(GetType(band_index)).Length) As Band_Structure
-    Public f_index As f_case = New f_case
-    Public b_index As band_index = New band_index
+    Public f_index As f_case
+    Public b_index As band_index
     Private trd As System.Threading.Thread
     'For Data 2
     Private trd2 As System.Threading.Thread
@@ -385,12 +385,9 @@ Partial Public Class T100PCHost
 #Region "Radiobutton"
     Private Sub RadioButton3_4_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton4.CheckedChanged, RadioButton3.CheckedChanged
 
-        Dim case_sel As Boolean = True
-
-
         ' Select Case True takes the first branch whose expression is True. The same handler runs
         ' for both band buttons.
-        Select Case case_sel
+        Select Case True
             Case RadioButton3.Checked
                 b_index = band_index.band_VHF
             Case RadioButton4.Checked
@@ -574,8 +571,8 @@ Partial Public Class T100PCHost
 
                         InitHscrollbar3()
 
-                        Band(b_index).Frequency_START = CInt(Local_Start_InputVal)
-                        Band(b_index).Frequency_STOP = CInt(Local_Stop_InputVal)
+                        Band(b_index).Frequency_START = Local_Start_InputVal
+                        Band(b_index).Frequency_STOP = Local_Stop_InputVal
                         Band(b_index).Frequency_CENTER = CInt(Local_CenterVal)
                         Band(b_index).Frequency_SPAN = CInt(Local_SpanVal)
                         Band(b_index).FreqInputType = Freq_IPType.Center
@@ -967,9 +964,7 @@ Partial Public Class T100PCHost
 #Region "Frequency Control  "
     Private Sub UpdateFrequencyBoxes()
 
-        Dim case_sel As Boolean = True
-
-        Select Case case_sel
+        Select Case True
             Case KHz_rdBtn.Checked
                 TextBox5.Text = Band(b_index).Frequency_START
 
@@ -1210,7 +1205,6 @@ Partial Public Class T100PCHost
     End Sub
 
     Private Sub Update_Chart1_Info(eX As Integer, eY As Integer, x_val As Integer)
-        Dim VertCursorPoint As Point = New Point(eX, eY)
         Dim HoriCursorPoint As Point = New Point(eX, eY)
         Dim y_Pos As Double
         Dim curFreq As Double
@@ -1261,7 +1255,7 @@ Partial Public Class T100PCHost
                 Case Chart1DisOpt.RETURN_LOSS
                     Label11.Text = "RL = " & (Chart1.Series("Series1").Points(x_val - 1).YValues(0)).ToString("#0.00") & " dB"
                 Case Chart1DisOpt.PHASE_ANGLE
-                    Label11.Text = "PHASE = " & (Chart1.Series("Series1").Points(x_val - 1).YValues(0)).ToString("#0.00") & "°"c.ToString
+                    Label11.Text = "PHASE = " & (Chart1.Series("Series1").Points(x_val - 1).YValues(0)).ToString("#0.00") & "°"
 
             End Select
 
@@ -1315,8 +1309,8 @@ Partial Public Class T100PCHost
                                 If ThData2.FreqTable(i).Valid Then
                                     Zr = ThData2.FreqTable(i).Mag
                                     Zp = ThData2.FreqTable(i).Pha
-                                    X = CDbl(Zp) / PhaseConstant * 180 / Math.PI
-                                    r = CDbl(Zr) / PhaseConstant
+                                    X = Zp / PhaseConstant * 180 / Math.PI
+                                    r = Zr / PhaseConstant
                                     ' Stored as X = phase in degrees and Y = |Γ|; Chart2_Paint
                                     ' reads them back in that order.
                                     Chart2.Series("Caled").Points.AddXY(Zp, Zr)
@@ -1765,7 +1759,7 @@ Partial Public Class T100PCHost
 
                     Case Chart2DisOpt.S11
                         Label13.Text = "|S11| ="
-                        Label14.Text = ZrVal3.ToString("#0.00") + " , " + ZpVal3.ToString("#0.00") + "°".ToString
+                        Label14.Text = ZrVal3.ToString("#0.00") + " , " + ZpVal3.ToString("#0.00") + "°"
 
 
                     Case Else
