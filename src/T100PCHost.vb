@@ -215,29 +215,29 @@ Partial Public Class T100PCHost
         Frequency = VHF_Frequency_Lower_Limit
         ' The upper bound C_Number_of_Data_Points + 1 leaves room for the 101 entries
         ' FillFreqTable2 can produce when it makes the count odd.
-        Band(0).FreqTable = New FreqTableStruct(C_Number_of_Data_Points + 1) {}
-        Band(1).FreqTable = New FreqTableStruct(C_Number_of_Data_Points + 1) {}
+        Band(band_index.band_VHF).FreqTable = New FreqTableStruct(C_Number_of_Data_Points + 1) {}
+        Band(band_index.band_UHF).FreqTable = New FreqTableStruct(C_Number_of_Data_Points + 1) {}
         Data2Thread.FreqTable = New FreqTableStruct(C_Number_of_Data_Points + 1) {}
 
-        Band(0).Frequency_Lower_Limit = VHF_Frequency_Lower_Limit
-        Band(0).Frequency_Upper_Limit = VHF_Frequency_Upper_Limit
-        Band(0).Frequency_STEP_Lower_Limit = VHF_Frequency_Step_Lower_Limit
-        Band(0).Frequency_STEP_Upper_Limit = VHF_Frequency_Step_Upper_Limit
-        Band(0).Frequency_START = VHF_Frequency_Lower_Limit
-        Band(0).Frequency_STOP = VHF_Frequency_Upper_Limit
-        Band(0).Frequency_CENTER = VHF_Frequency_Lower_Limit + (VHF_Frequency_Upper_Limit - VHF_Frequency_Lower_Limit) / 2
-        Band(0).Frequency_SPAN = (VHF_Frequency_Upper_Limit - VHF_Frequency_Lower_Limit)
-        Band(0).Frequency_STEP = Band(0).Frequency_SPAN / C_Number_of_Data_Points
+        Band(band_index.band_VHF).Frequency_Lower_Limit = VHF_Frequency_Lower_Limit
+        Band(band_index.band_VHF).Frequency_Upper_Limit = VHF_Frequency_Upper_Limit
+        Band(band_index.band_VHF).Frequency_STEP_Lower_Limit = VHF_Frequency_Step_Lower_Limit
+        Band(band_index.band_VHF).Frequency_STEP_Upper_Limit = VHF_Frequency_Step_Upper_Limit
+        Band(band_index.band_VHF).Frequency_START = VHF_Frequency_Lower_Limit
+        Band(band_index.band_VHF).Frequency_STOP = VHF_Frequency_Upper_Limit
+        Band(band_index.band_VHF).Frequency_CENTER = VHF_Frequency_Lower_Limit + (VHF_Frequency_Upper_Limit - VHF_Frequency_Lower_Limit) / 2
+        Band(band_index.band_VHF).Frequency_SPAN = (VHF_Frequency_Upper_Limit - VHF_Frequency_Lower_Limit)
+        Band(band_index.band_VHF).Frequency_STEP = Band(band_index.band_VHF).Frequency_SPAN / C_Number_of_Data_Points
 
-        Band(1).Frequency_Lower_Limit = UHF_Frequency_Lower_Limit
-        Band(1).Frequency_Upper_Limit = UHF_Frequency_Upper_Limit
-        Band(1).Frequency_STEP_Lower_Limit = UHF_Frequency_Step_Lower_Limit
-        Band(1).Frequency_STEP_Upper_Limit = UHF_Frequency_Step_Upper_Limit
-        Band(1).Frequency_START = UHF_Frequency_Lower_Limit
-        Band(1).Frequency_STOP = UHF_Frequency_Upper_Limit
-        Band(1).Frequency_CENTER = UHF_Frequency_Lower_Limit + (UHF_Frequency_Upper_Limit - UHF_Frequency_Lower_Limit) / 2
-        Band(1).Frequency_SPAN = (UHF_Frequency_Upper_Limit - UHF_Frequency_Lower_Limit)
-        Band(1).Frequency_STEP = Band(1).Frequency_SPAN / C_Number_of_Data_Points
+        Band(band_index.band_UHF).Frequency_Lower_Limit = UHF_Frequency_Lower_Limit
+        Band(band_index.band_UHF).Frequency_Upper_Limit = UHF_Frequency_Upper_Limit
+        Band(band_index.band_UHF).Frequency_STEP_Lower_Limit = UHF_Frequency_Step_Lower_Limit
+        Band(band_index.band_UHF).Frequency_STEP_Upper_Limit = UHF_Frequency_Step_Upper_Limit
+        Band(band_index.band_UHF).Frequency_START = UHF_Frequency_Lower_Limit
+        Band(band_index.band_UHF).Frequency_STOP = UHF_Frequency_Upper_Limit
+        Band(band_index.band_UHF).Frequency_CENTER = UHF_Frequency_Lower_Limit + (UHF_Frequency_Upper_Limit - UHF_Frequency_Lower_Limit) / 2
+        Band(band_index.band_UHF).Frequency_SPAN = (UHF_Frequency_Upper_Limit - UHF_Frequency_Lower_Limit)
+        Band(band_index.band_UHF).Frequency_STEP = Band(band_index.band_UHF).Frequency_SPAN / C_Number_of_Data_Points
 
         Band(b_index).FreqInputType = Freq_IPType.StartStop
 
@@ -423,8 +423,8 @@ Partial Public Class T100PCHost
 #Region "Textbox"
     Private Sub TextBox5_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
 
-        ' Asc 13 is Enter; any other key just edits the box.
-        If Asc(e.KeyChar) = 13 Then
+        ' Enter applies the entry; any other key just edits the box.
+        If e.KeyChar = ControlChars.Cr Then
             If CheckBox1.Checked = True Then
                 StopThread()
             End If
@@ -438,7 +438,7 @@ Partial Public Class T100PCHost
     End Sub
     Private Sub TextBox6_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox6.KeyPress
 
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ControlChars.Cr Then
             If CheckBox1.Checked = True Then
                 StopThread()
             End If
@@ -453,7 +453,7 @@ Partial Public Class T100PCHost
 
     Private Sub TextBox8_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox8.KeyPress
 
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ControlChars.Cr Then
             If CheckBox1.Checked = True Then
                 StopThread()
             End If
@@ -467,7 +467,7 @@ Partial Public Class T100PCHost
     End Sub
     Private Sub TextBox9_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox9.KeyPress
 
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ControlChars.Cr Then
             If CheckBox1.Checked = True Then
                 StopThread()
             End If
@@ -753,7 +753,7 @@ Partial Public Class T100PCHost
                                     .PortName = serialport.ToString
                                     .BaudRate = 115200
                                     .Parity = IO.Ports.Parity.None
-                                    .DataBits = &H8
+                                    .DataBits = 8
                                     .StopBits = IO.Ports.StopBits.One
                                     .Handshake = IO.Ports.Handshake.None
                                     .ReadTimeout = 1000
@@ -939,7 +939,7 @@ Partial Public Class T100PCHost
                 .PortName = serialport.ToString
                 .BaudRate = 115200
                 .Parity = IO.Ports.Parity.None
-                .DataBits = &H8
+                .DataBits = 8
                 .StopBits = IO.Ports.StopBits.One
                 .Handshake = IO.Ports.Handshake.None
                 .ReadTimeout = 1000
