@@ -1502,7 +1502,7 @@ Partial Public Class T100PCHost
         Try
 
             Dim TopLeftPoint As Point
-            Dim CentorPoint As Point
+            Dim CenterPoint As Point
             Dim FarPts As Point
             Dim CircSize As Integer
             Dim TextBoxFont As Font
@@ -1512,22 +1512,22 @@ Partial Public Class T100PCHost
             TextBoxFont = New System.Drawing.Font("Arial", 10, FontStyle.Bold)
 
 
-            CentorPoint.X = Chart2.Size.Width / 2
-            CentorPoint.Y = Chart2.Size.Height / 2
+            CenterPoint.X = Chart2.Size.Width / 2
+            CenterPoint.Y = Chart2.Size.Height / 2
             ' The outer circle is 80 % of the width, and |Γ| = 1 maps to its radius R. Example:
             ' width 545 gives 436 px, so R = 218.
             CircSize = Chart2.Size.Width / 100 * 80
 
             TopLeftPoint.X = (Chart2.Size.Width - CircSize) / 2
             TopLeftPoint.Y = (Chart2.Size.Height - CircSize) / 2
-            Dim R_LeftPts_X As Integer = CentorPoint.X - CircSize / 2
-            Dim R_LeftPts_Y As Integer = CentorPoint.Y
-            Dim R_RightPts_X As Integer = CentorPoint.X + CircSize / 2
-            Dim R_RightPts_Y As Integer = CentorPoint.Y
-            Dim X_TopPts_X As Integer = CentorPoint.X
-            Dim X_TopPts_Y As Integer = CentorPoint.Y - CircSize / 2
-            Dim X_BottomPts_X As Integer = CentorPoint.X
-            Dim X_BottomPts_Y As Integer = CentorPoint.Y + CircSize / 2
+            Dim R_LeftPts_X As Integer = CenterPoint.X - CircSize / 2
+            Dim R_LeftPts_Y As Integer = CenterPoint.Y
+            Dim R_RightPts_X As Integer = CenterPoint.X + CircSize / 2
+            Dim R_RightPts_Y As Integer = CenterPoint.Y
+            Dim X_TopPts_X As Integer = CenterPoint.X
+            Dim X_TopPts_Y As Integer = CenterPoint.Y - CircSize / 2
+            Dim X_BottomPts_X As Integer = CenterPoint.X
+            Dim X_BottomPts_Y As Integer = CenterPoint.Y + CircSize / 2
             Dim R As Double = ((Chart2.Size.Width / 100 * 80) / 2)
 
             e.Graphics.DrawLine(Pens.Black, R_LeftPts_X, R_LeftPts_Y, R_RightPts_X, R_RightPts_Y)
@@ -1539,28 +1539,28 @@ Partial Public Class T100PCHost
                     While (Magnify >= 0)
                         ' Resistance circles of diameter CircSize × Magnify for Magnify = 1, 5/6,
                         ' 4/6 and so on, all touching the right end of the horizontal axis.
-                        FarPts.X = CentorPoint.X + CircSize / 2 * (1 - Magnify)
-                        FarPts.Y = CentorPoint.Y
+                        FarPts.X = CenterPoint.X + CircSize / 2 * (1 - Magnify)
+                        FarPts.Y = CenterPoint.Y
                         DrawCircleByCenter(e, FarPts, CInt(CircSize * Magnify))
                         Magnify -= 1 / 6
                     End While
 
                     Dim TopPtsAry(12) As Point
-                    TopPtsAry(0).X = CentorPoint.X + R
-                    TopPtsAry(0).Y = CentorPoint.Y
-                    TopPtsAry(6).X = CentorPoint.X - R
-                    TopPtsAry(6).Y = CentorPoint.Y
+                    TopPtsAry(0).X = CenterPoint.X + R
+                    TopPtsAry(0).Y = CenterPoint.Y
+                    TopPtsAry(6).X = CenterPoint.X - R
+                    TopPtsAry(6).Y = CenterPoint.Y
                     'Bottom Arc
                     Dim TmpArcCent As New Point
                     Dim TmpArcSize As Integer
                     Dim ArcAng As Integer
-                    TmpArcCent.X = CentorPoint.X + CircSize / 2
+                    TmpArcCent.X = CenterPoint.X + CircSize / 2
                     ' An arc of radius R / x through the right end marks normalized reactance x.
                     ' With Zo = 50, diameter CircSize/4 (radius R/4) is x = 4, so it is labelled
                     ' j200 and −j200. Doubling the size each time gives 100, 50, 25 and 12.5.
                     TmpArcSize = CircSize * 1 / 4
-                    TmpArcCent.Y = CentorPoint.Y - TmpArcSize / 2
-                    ArcAng = CalArcAngle(CInt(R), CentorPoint, TmpArcSize / 2, TmpArcCent)
+                    TmpArcCent.Y = CenterPoint.Y - TmpArcSize / 2
+                    ArcAng = CalArcAngle(CInt(R), CenterPoint, TmpArcSize / 2, TmpArcCent)
                     ' Cal_RotateXY counts counter-clockwise, so 270 − ArcAng points the same way
                     ' as GDI+'s 90 + ArcAng. That is the arc's end on the outer circle, where its
                     ' label goes.
@@ -1570,49 +1570,49 @@ Partial Public Class T100PCHost
                     ' the axis.
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 90, ArcAng)
 
-                    TmpArcCent.Y = CentorPoint.Y + CircSize * 1 / 8
+                    TmpArcCent.Y = CenterPoint.Y + CircSize * 1 / 8
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 270 - ArcAng, ArcAng)
                     ' For the lower arc, the label point is where the arc starts on the outer
                     ' circle.
                     Cal_RotateXY(1, 90 + ArcAng, TmpArcSize / 2, TmpArcCent, TopPtsAry(1))
 
                     TmpArcSize = CircSize * 1 / 2
-                    TmpArcCent.Y = CentorPoint.Y - TmpArcSize / 2
-                    ArcAng = CalArcAngle(CInt(R), CentorPoint, TmpArcSize / 2, TmpArcCent)
+                    TmpArcCent.Y = CenterPoint.Y - TmpArcSize / 2
+                    ArcAng = CalArcAngle(CInt(R), CenterPoint, TmpArcSize / 2, TmpArcCent)
                     Cal_RotateXY(1, 270 - ArcAng, TmpArcSize / 2, TmpArcCent, TopPtsAry(10))
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 90, ArcAng)
 
-                    TmpArcCent.Y = CentorPoint.Y + CircSize * 1 / 4
+                    TmpArcCent.Y = CenterPoint.Y + CircSize * 1 / 4
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 270 - ArcAng, ArcAng)
                     Cal_RotateXY(1, 90 + ArcAng, TmpArcSize / 2, TmpArcCent, TopPtsAry(2))
 
                     TmpArcSize = CircSize
-                    TmpArcCent.Y = CentorPoint.Y - TmpArcSize / 2
-                    ArcAng = CalArcAngle(CInt(R), CentorPoint, TmpArcSize / 2, TmpArcCent)
+                    TmpArcCent.Y = CenterPoint.Y - TmpArcSize / 2
+                    ArcAng = CalArcAngle(CInt(R), CenterPoint, TmpArcSize / 2, TmpArcCent)
                     Cal_RotateXY(1, 270 - ArcAng, TmpArcSize / 2, TmpArcCent, TopPtsAry(9))
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 90, ArcAng)
 
-                    TmpArcCent.Y = CentorPoint.Y + CircSize * 1 / 2
+                    TmpArcCent.Y = CenterPoint.Y + CircSize * 1 / 2
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 270 - ArcAng, ArcAng)
                     Cal_RotateXY(1, 90 + ArcAng, TmpArcSize / 2, TmpArcCent, TopPtsAry(3))
 
                     TmpArcSize = CircSize * 2
-                    TmpArcCent.Y = CentorPoint.Y - TmpArcSize / 2
-                    ArcAng = CalArcAngle(CInt(R), CentorPoint, TmpArcSize / 2, TmpArcCent)
+                    TmpArcCent.Y = CenterPoint.Y - TmpArcSize / 2
+                    ArcAng = CalArcAngle(CInt(R), CenterPoint, TmpArcSize / 2, TmpArcCent)
                     Cal_RotateXY(1, 270 - ArcAng, TmpArcSize / 2, TmpArcCent, TopPtsAry(8))
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 90, ArcAng)
 
-                    TmpArcCent.Y = CentorPoint.Y + CircSize
+                    TmpArcCent.Y = CenterPoint.Y + CircSize
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 270 - ArcAng, ArcAng)
                     Cal_RotateXY(1, 90 + ArcAng, TmpArcSize / 2, TmpArcCent, TopPtsAry(4))
 
                     TmpArcSize = CircSize * 4
-                    TmpArcCent.Y = CentorPoint.Y - TmpArcSize / 2
-                    ArcAng = CalArcAngle(CInt(R), CentorPoint, TmpArcSize / 2, TmpArcCent)
+                    TmpArcCent.Y = CenterPoint.Y - TmpArcSize / 2
+                    ArcAng = CalArcAngle(CInt(R), CenterPoint, TmpArcSize / 2, TmpArcCent)
                     Cal_RotateXY(1, 270 - ArcAng, TmpArcSize / 2, TmpArcCent, TopPtsAry(7))
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 90, ArcAng)
 
-                    TmpArcCent.Y = CentorPoint.Y + CircSize * 2
+                    TmpArcCent.Y = CenterPoint.Y + CircSize * 2
                     DrawArcByCenter(e, TmpArcCent, TmpArcSize, 270 - ArcAng, ArcAng)
                     Cal_RotateXY(1, 90 + ArcAng, TmpArcSize / 2, TmpArcCent, TopPtsAry(5))
 
@@ -1635,37 +1635,37 @@ Partial Public Class T100PCHost
 
 
                     e.Graphics.DrawEllipse(Pens.Black, TopLeftPoint.X, TopLeftPoint.Y, CircSize, CircSize)
-                    DrawCircleByCenter(e, CentorPoint, CircSize)
+                    DrawCircleByCenter(e, CenterPoint, CircSize)
 
-                    DrawCircleByCenter(e, CentorPoint, CInt(CircSize * 0.8))
-                    DrawCircleByCenter(e, CentorPoint, CInt(CircSize * 0.6))
-                    DrawCircleByCenter(e, CentorPoint, CInt(CircSize * 0.4))
-                    DrawCircleByCenter(e, CentorPoint, CInt(CircSize * 0.2))
-
-
-                    DrawRotateLine(e, 30, CentorPoint, CInt(R))
-                    DrawRotateLine(e, 60, CentorPoint, CInt(R))
-
-                    DrawRotateLine(e, 120, CentorPoint, CInt(R))
-                    DrawRotateLine(e, 150, CentorPoint, CInt(R))
-
-                    DrawRotateLine(e, 210, CentorPoint, CInt(R))
-                    DrawRotateLine(e, 240, CentorPoint, CInt(R))
+                    DrawCircleByCenter(e, CenterPoint, CInt(CircSize * 0.8))
+                    DrawCircleByCenter(e, CenterPoint, CInt(CircSize * 0.6))
+                    DrawCircleByCenter(e, CenterPoint, CInt(CircSize * 0.4))
+                    DrawCircleByCenter(e, CenterPoint, CInt(CircSize * 0.2))
 
 
-                    DrawRotateLine(e, 300, CentorPoint, CInt(R))
-                    DrawRotateLine(e, 330, CentorPoint, CInt(R))
+                    DrawRotateLine(e, 30, CenterPoint, CInt(R))
+                    DrawRotateLine(e, 60, CenterPoint, CInt(R))
+
+                    DrawRotateLine(e, 120, CenterPoint, CInt(R))
+                    DrawRotateLine(e, 150, CenterPoint, CInt(R))
+
+                    DrawRotateLine(e, 210, CenterPoint, CInt(R))
+                    DrawRotateLine(e, 240, CenterPoint, CInt(R))
+
+
+                    DrawRotateLine(e, 300, CenterPoint, CInt(R))
+                    DrawRotateLine(e, 330, CenterPoint, CInt(R))
 
                     ' DrawCircleText does not flip Y, so screen angle 30° lies below the axis and
                     ' is labelled −30.
                     Dim AngleLabel() As String = New String() {"0", "-30", "-60", "-90", "-120", "-150", "180", "150", "120", "90", "60", "30"}
 
                     For index = 0 To 330 Step 30
-                        DrawCircleText(e, index, CentorPoint.X - 10, CentorPoint.Y - 6, CInt(R + 20), AngleLabel(index / 30))
+                        DrawCircleText(e, index, CenterPoint.X - 10, CenterPoint.Y - 6, CInt(R + 20), AngleLabel(index / 30))
                     Next
 
                     For index2 As Double = 0 To 1 Step 0.2
-                        DrawYAxesText(e, CentorPoint.X, CentorPoint.Y, CInt(R * index2), index2.ToString)
+                        DrawYAxesText(e, CenterPoint.X, CenterPoint.Y, CInt(R * index2), index2.ToString)
                     Next
 
             End Select
@@ -1685,7 +1685,7 @@ Partial Public Class T100PCHost
                 End If
                 ZrVal = Chart2.Series("Caled").Points(HScrollBar3.Value).YValues(0)
                 ZpVal = Chart2.Series("Caled").Points(HScrollBar3.Value).XValue
-                Cal_RotateXY(ZrVal, ZpVal, CInt(R), CentorPoint, CoordResult)
+                Cal_RotateXY(ZrVal, ZpVal, CInt(R), CenterPoint, CoordResult)
 
                 e.Graphics.DrawLine(Pens.Red, 0, CoordResult.Y, Chart2.Size.Width, CoordResult.Y)
                 e.Graphics.DrawLine(Pens.Red, CoordResult.X, 0, CoordResult.X, Chart2.Size.Height)
@@ -1695,7 +1695,7 @@ Partial Public Class T100PCHost
                     For i = 0 To FreqTableLength - 1
                         ZrVal = Chart2.Series("Caled").Points(i).YValues(0)
                         ZpVal = Chart2.Series("Caled").Points(i).XValue
-                        Cal_RotateXY(ZrVal, ZpVal, CInt(R), CentorPoint, CoordResult)
+                        Cal_RotateXY(ZrVal, ZpVal, CInt(R), CenterPoint, CoordResult)
                         If Not Chart2.Series("Caled").Points(i).IsEmpty Then
                             pts.Add(New Point(CoordResult.X, CoordResult.Y))
                         End If
@@ -1706,7 +1706,7 @@ Partial Public Class T100PCHost
                 Else
                     ZrVal = Chart2.Series("Caled").Points(0).YValues(0)
                     ZpVal = Chart2.Series("Caled").Points(0).XValue
-                    Cal_RotateXY(ZrVal, ZpVal, CInt(R), CentorPoint, CoordResult)
+                    Cal_RotateXY(ZrVal, ZpVal, CInt(R), CenterPoint, CoordResult)
                     e.Graphics.FillEllipse(Brushes.Blue, CoordResult.X, CoordResult.Y, 3, 3)
                 End If
                 Dim CurFreq As Double
@@ -1839,12 +1839,12 @@ Partial Public Class T100PCHost
         tmpUpY = CInt(Center.Y - Size / 2)
         e.Graphics.DrawEllipse(Pens.Black, tmpLeftX, tmpUpY, Size, Size)
     End Sub
-    Private Sub DrawArcByCenter(ByRef e As System.Windows.Forms.PaintEventArgs, arcCenter As Point, CircleSize As Integer, startAng As Integer, stopAng As Integer)
+    Private Sub DrawArcByCenter(ByRef e As System.Windows.Forms.PaintEventArgs, arcCenter As Point, CircleSize As Integer, startAng As Integer, sweepAng As Integer)
         Dim tmpLeftX As Integer
         Dim tmpUpY As Integer
         tmpLeftX = CInt(arcCenter.X - CircleSize / 2)
         tmpUpY = CInt(arcCenter.Y - CircleSize / 2)
-        e.Graphics.DrawArc(Pens.Black, tmpLeftX, tmpUpY, CircleSize, CircleSize, startAng, stopAng)
+        e.Graphics.DrawArc(Pens.Black, tmpLeftX, tmpUpY, CircleSize, CircleSize, startAng, sweepAng)
     End Sub
     ''' <summary>
     ''' The law of cosines gives the angle at the arc center between the line to the circle center
