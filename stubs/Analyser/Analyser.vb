@@ -3,7 +3,8 @@
 ' never hangs up when the program closes it, registers the slave's path as the bridge's driver
 ' does on plug-in (\Device\Silabser0 under HKLM\HARDWARE\DEVICEMAP\SERIALCOMM; under Mono, HKLM
 ' is the folder named by MONO_REGISTRY_PATH), prints it, and answers the program:
-'   "D"                ends any sweep;
+'   "D"                ends any sweep, and drops the replies that the program has not read (as
+'                      a serial port that the program has just opened holds none);
 '   "m" + six digits   start (kHz), echoed as a line; then six digits, the stop, echoed;
 '                      then six digits, the step, echoed unpadded ("000075" -> "75");
 '   "n"                the next point f = start + k * step (the last clamped to stop), as the
@@ -42,6 +43,7 @@ Module Analyser
         While c >= 0
             If c = AscW("D"c) Then
                 Console.Error.WriteLine("D")
+                pty.FlushUnread()
                 field = 0
                 sweeping = False
             ElseIf c = AscW("m"c) Then
@@ -89,7 +91,8 @@ End Module
 Public Class PseudoTerminal
     Private Const O_RDWR As Integer = 2
     Private Const O_NOCTTY As Integer = &H100
-    Private ReadOnly Master As Integer
+    Private Const TCIFLUSH As Integer = 0
+    Private ReadOnly Master, Slave As Integer
     Public ReadOnly Port As String
 
     <DllImport("libc", SetLastError:=True)>
@@ -113,6 +116,9 @@ Public Class PseudoTerminal
     <DllImport("libc", SetLastError:=True)>
     Private Shared Function write(fd As Integer, buffer As Byte(), count As IntPtr) As IntPtr
     End Function
+    <DllImport("libc", SetLastError:=True)>
+    Private Shared Function tcflush(fd As Integer, queue As Integer) As Integer
+    End Function
 
     Public Sub New()
         Master = posix_openpt(O_RDWR Or O_NOCTTY)
@@ -120,7 +126,12 @@ Public Class PseudoTerminal
             Throw New IO.IOException("No pseudo-terminal: error " & Marshal.GetLastWin32Error())
         End If
         Port = Marshal.PtrToStringAnsi(ptsname(Master))
-        open(Port, O_RDWR Or O_NOCTTY)
+        Slave = open(Port, O_RDWR Or O_NOCTTY)
+    End Sub
+
+    ''' <summary>Drops what was written to the port and not yet read by the program.</summary>
+    Public Sub FlushUnread()
+        tcflush(Slave, TCIFLUSH)
     End Sub
 
     ''' <summary>The next byte the program wrote to the port, or -1 when none can be read.</summary>
